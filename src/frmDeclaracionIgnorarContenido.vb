@@ -195,37 +195,37 @@ Public Class frmDeclaracionIgnorarContenido
         Next
     End Sub
     ''' <summary>
-    ''' Sends every direct-child TextBox to a report. With DirectPrint, the ordinary fields go to
-    ''' ReportViewer1 and Imprimir refreshes it once afterwards.
+    ''' Sends every direct-child TextBox to a report. With DirectPrint, every field, the CODIGO
+    ''' characters included, goes to ReportViewer1 and Imprimir refreshes it once afterwards.
     ''' </summary>
     Private Sub ActualizarCamposImprimir(Optional ByVal DirectPrint As Boolean = False)
         For Each ctrl As Control In Me.Controls
             If TypeOf ctrl Is TextBox Then
                 If ctrl.Name = "txtCodigo1" Then
-                    ActualizarCampoVistaPrevia("Codigo1_1", "")
-                    ActualizarCampoVistaPrevia("Codigo1_2", "")
-                    ActualizarCampoVistaPrevia("Codigo1_3", "")
-                    ActualizarCampoVistaPrevia("Codigo1_4", "")
-                    ActualizarCampoVistaPrevia("Codigo1_5", "")
+                    ActualizarCampo("Codigo1_1", "", DirectPrint)
+                    ActualizarCampo("Codigo1_2", "", DirectPrint)
+                    ActualizarCampo("Codigo1_3", "", DirectPrint)
+                    ActualizarCampo("Codigo1_4", "", DirectPrint)
+                    ActualizarCampo("Codigo1_5", "", DirectPrint)
 
                     ' Not Length < n is the same guard as Length >= n.
-                    If Not ctrl.Text.Length < 1 Then ActualizarCampoVistaPrevia("Codigo1_1", ctrl.Text.Substring(0, 1))
-                    If Not ctrl.Text.Length < 2 Then ActualizarCampoVistaPrevia("Codigo1_2", ctrl.Text.Substring(1, 1))
-                    If Not ctrl.Text.Length < 3 Then ActualizarCampoVistaPrevia("Codigo1_3", ctrl.Text.Substring(2, 1))
-                    If Not ctrl.Text.Length < 4 Then ActualizarCampoVistaPrevia("Codigo1_4", ctrl.Text.Substring(3, 1))
-                    If Not ctrl.Text.Length < 5 Then ActualizarCampoVistaPrevia("Codigo1_5", ctrl.Text.Substring(4, 1))
+                    If Not ctrl.Text.Length < 1 Then ActualizarCampo("Codigo1_1", ctrl.Text.Substring(0, 1), DirectPrint)
+                    If Not ctrl.Text.Length < 2 Then ActualizarCampo("Codigo1_2", ctrl.Text.Substring(1, 1), DirectPrint)
+                    If Not ctrl.Text.Length < 3 Then ActualizarCampo("Codigo1_3", ctrl.Text.Substring(2, 1), DirectPrint)
+                    If Not ctrl.Text.Length < 4 Then ActualizarCampo("Codigo1_4", ctrl.Text.Substring(3, 1), DirectPrint)
+                    If Not ctrl.Text.Length < 5 Then ActualizarCampo("Codigo1_5", ctrl.Text.Substring(4, 1), DirectPrint)
                 ElseIf ctrl.Name = "txtCodigo2" Then
-                    ActualizarCampoVistaPrevia("Codigo2_1", "")
-                    ActualizarCampoVistaPrevia("Codigo2_2", "")
-                    ActualizarCampoVistaPrevia("Codigo2_3", "")
-                    ActualizarCampoVistaPrevia("Codigo2_4", "")
-                    ActualizarCampoVistaPrevia("Codigo2_5", "")
+                    ActualizarCampo("Codigo2_1", "", DirectPrint)
+                    ActualizarCampo("Codigo2_2", "", DirectPrint)
+                    ActualizarCampo("Codigo2_3", "", DirectPrint)
+                    ActualizarCampo("Codigo2_4", "", DirectPrint)
+                    ActualizarCampo("Codigo2_5", "", DirectPrint)
 
-                    If Not ctrl.Text.Length < 1 Then ActualizarCampoVistaPrevia("Codigo2_1", ctrl.Text.Substring(0, 1))
-                    If Not ctrl.Text.Length < 2 Then ActualizarCampoVistaPrevia("Codigo2_2", ctrl.Text.Substring(1, 1))
-                    If Not ctrl.Text.Length < 3 Then ActualizarCampoVistaPrevia("Codigo2_3", ctrl.Text.Substring(2, 1))
-                    If Not ctrl.Text.Length < 4 Then ActualizarCampoVistaPrevia("Codigo2_4", ctrl.Text.Substring(3, 1))
-                    If Not ctrl.Text.Length < 5 Then ActualizarCampoVistaPrevia("Codigo2_5", ctrl.Text.Substring(4, 1))
+                    If Not ctrl.Text.Length < 1 Then ActualizarCampo("Codigo2_1", ctrl.Text.Substring(0, 1), DirectPrint)
+                    If Not ctrl.Text.Length < 2 Then ActualizarCampo("Codigo2_2", ctrl.Text.Substring(1, 1), DirectPrint)
+                    If Not ctrl.Text.Length < 3 Then ActualizarCampo("Codigo2_3", ctrl.Text.Substring(2, 1), DirectPrint)
+                    If Not ctrl.Text.Length < 4 Then ActualizarCampo("Codigo2_4", ctrl.Text.Substring(3, 1), DirectPrint)
+                    If Not ctrl.Text.Length < 5 Then ActualizarCampo("Codigo2_5", ctrl.Text.Substring(4, 1), DirectPrint)
                 Else
                     ActualizarCampo(ctrl.Tag, ctrl.Text, DirectPrint)
                 End If
