@@ -32,7 +32,7 @@ Public Class frmDeclaracionIgnorarContenido
     ''' Only direct children of the form are wired. TextBoxes inside panels, such as
     ''' txtCampoSeleccionado, get none of these handlers.
     ''' </summary>
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmDeclaracionIgnorarContenido_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             'Asignar manejadores de eventos a todos los TextBox del formulario
             For Each ctrl As Control In Me.Controls
