@@ -141,7 +141,7 @@ Public Class frmDeclaracionIgnorarContenido
 
         ' An unchanged value sends nothing to the report.
         If Not ValorAnterior = textBox.Text Then
-            Dim txt As String = DirectCast(sender, TextBox).Text
+            Dim txt As String = textBox.Text
 
             ' The code boxes are matched by Name, not Tag, so their Tag values are never sent.
             ' Each character goes to its own parameter. MaxLength is 5, so five slots cover the
@@ -175,7 +175,7 @@ Public Class frmDeclaracionIgnorarContenido
                 If txt.Length > 4 Then ActualizarCampo("Codigo2_5", txt.Substring(4, 1))
             Else
                 ' For every other TextBox, the Tag is the report parameter name.
-                ActualizarCampo(DirectCast(sender, TextBox).Tag, txt)
+                ActualizarCampo(textBox.Tag, txt)
             End If
         End If
 
