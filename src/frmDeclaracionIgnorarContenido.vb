@@ -208,12 +208,11 @@ Public Class frmDeclaracionIgnorarContenido
                     ActualizarCampo("Codigo1_4", "", DirectPrint)
                     ActualizarCampo("Codigo1_5", "", DirectPrint)
 
-                    ' Not Length < n is the same guard as Length >= n.
-                    If Not ctrl.Text.Length < 1 Then ActualizarCampo("Codigo1_1", ctrl.Text.Substring(0, 1), DirectPrint)
-                    If Not ctrl.Text.Length < 2 Then ActualizarCampo("Codigo1_2", ctrl.Text.Substring(1, 1), DirectPrint)
-                    If Not ctrl.Text.Length < 3 Then ActualizarCampo("Codigo1_3", ctrl.Text.Substring(2, 1), DirectPrint)
-                    If Not ctrl.Text.Length < 4 Then ActualizarCampo("Codigo1_4", ctrl.Text.Substring(3, 1), DirectPrint)
-                    If Not ctrl.Text.Length < 5 Then ActualizarCampo("Codigo1_5", ctrl.Text.Substring(4, 1), DirectPrint)
+                    If ctrl.Text.Length > 0 Then ActualizarCampo("Codigo1_1", ctrl.Text.Substring(0, 1), DirectPrint)
+                    If ctrl.Text.Length > 1 Then ActualizarCampo("Codigo1_2", ctrl.Text.Substring(1, 1), DirectPrint)
+                    If ctrl.Text.Length > 2 Then ActualizarCampo("Codigo1_3", ctrl.Text.Substring(2, 1), DirectPrint)
+                    If ctrl.Text.Length > 3 Then ActualizarCampo("Codigo1_4", ctrl.Text.Substring(3, 1), DirectPrint)
+                    If ctrl.Text.Length > 4 Then ActualizarCampo("Codigo1_5", ctrl.Text.Substring(4, 1), DirectPrint)
                 ElseIf ctrl.Name = "txtCodigo2" Then
                     ActualizarCampo("Codigo2_1", "", DirectPrint)
                     ActualizarCampo("Codigo2_2", "", DirectPrint)
@@ -221,11 +220,11 @@ Public Class frmDeclaracionIgnorarContenido
                     ActualizarCampo("Codigo2_4", "", DirectPrint)
                     ActualizarCampo("Codigo2_5", "", DirectPrint)
 
-                    If Not ctrl.Text.Length < 1 Then ActualizarCampo("Codigo2_1", ctrl.Text.Substring(0, 1), DirectPrint)
-                    If Not ctrl.Text.Length < 2 Then ActualizarCampo("Codigo2_2", ctrl.Text.Substring(1, 1), DirectPrint)
-                    If Not ctrl.Text.Length < 3 Then ActualizarCampo("Codigo2_3", ctrl.Text.Substring(2, 1), DirectPrint)
-                    If Not ctrl.Text.Length < 4 Then ActualizarCampo("Codigo2_4", ctrl.Text.Substring(3, 1), DirectPrint)
-                    If Not ctrl.Text.Length < 5 Then ActualizarCampo("Codigo2_5", ctrl.Text.Substring(4, 1), DirectPrint)
+                    If ctrl.Text.Length > 0 Then ActualizarCampo("Codigo2_1", ctrl.Text.Substring(0, 1), DirectPrint)
+                    If ctrl.Text.Length > 1 Then ActualizarCampo("Codigo2_2", ctrl.Text.Substring(1, 1), DirectPrint)
+                    If ctrl.Text.Length > 2 Then ActualizarCampo("Codigo2_3", ctrl.Text.Substring(2, 1), DirectPrint)
+                    If ctrl.Text.Length > 3 Then ActualizarCampo("Codigo2_4", ctrl.Text.Substring(3, 1), DirectPrint)
+                    If ctrl.Text.Length > 4 Then ActualizarCampo("Codigo2_5", ctrl.Text.Substring(4, 1), DirectPrint)
                 Else
                     ActualizarCampo(ctrl.Tag, ctrl.Text, DirectPrint)
                 End If
