@@ -49,8 +49,8 @@ Partial Class frmDeclaracionIgnorarContenido
         Me.txtFechaEntDeposito = New System.Windows.Forms.TextBox()
         Me.txtFechaPresentacion = New System.Windows.Forms.TextBox()
         Me.txtNro = New System.Windows.Forms.TextBox()
-        Me.TextBox1 = New System.Windows.Forms.TextBox()
-        Me.TextBox2 = New System.Windows.Forms.TextBox()
+        Me.txtRegistroImportador = New System.Windows.Forms.TextBox()
+        Me.txtRegistroDespachante = New System.Windows.Forms.TextBox()
         Me.ReportViewer1 = New Microsoft.Reporting.WinForms.ReportViewer()
         Me.panelVistaPrevia = New System.Windows.Forms.Panel()
         Me.Label2 = New System.Windows.Forms.Label()
@@ -348,23 +348,23 @@ Partial Class frmDeclaracionIgnorarContenido
         Me.txtNro.TabIndex = 2
         Me.txtNro.Tag = "Nro"
         '
-        'TextBox1
+        'txtRegistroImportador
         '
-        Me.TextBox1.AccessibleDescription = "Registro N°"
-        Me.TextBox1.Location = New System.Drawing.Point(202, 254)
-        Me.TextBox1.Name = "TextBox1"
-        Me.TextBox1.Size = New System.Drawing.Size(78, 20)
-        Me.TextBox1.TabIndex = 5
-        Me.TextBox1.Tag = "RegistroImportador"
+        Me.txtRegistroImportador.AccessibleDescription = "Registro N°"
+        Me.txtRegistroImportador.Location = New System.Drawing.Point(202, 254)
+        Me.txtRegistroImportador.Name = "txtRegistroImportador"
+        Me.txtRegistroImportador.Size = New System.Drawing.Size(78, 20)
+        Me.txtRegistroImportador.TabIndex = 5
+        Me.txtRegistroImportador.Tag = "RegistroImportador"
         '
-        'TextBox2
+        'txtRegistroDespachante
         '
-        Me.TextBox2.AccessibleDescription = "Registro N°"
-        Me.TextBox2.Location = New System.Drawing.Point(478, 255)
-        Me.TextBox2.Name = "TextBox2"
-        Me.TextBox2.Size = New System.Drawing.Size(68, 20)
-        Me.TextBox2.TabIndex = 8
-        Me.TextBox2.Tag = "RegistroDespachante"
+        Me.txtRegistroDespachante.AccessibleDescription = "Registro N°"
+        Me.txtRegistroDespachante.Location = New System.Drawing.Point(478, 255)
+        Me.txtRegistroDespachante.Name = "txtRegistroDespachante"
+        Me.txtRegistroDespachante.Size = New System.Drawing.Size(68, 20)
+        Me.txtRegistroDespachante.TabIndex = 8
+        Me.txtRegistroDespachante.Tag = "RegistroDespachante"
         '
         'ReportViewer1
         '
@@ -500,8 +500,8 @@ Partial Class frmDeclaracionIgnorarContenido
         Me.Controls.Add(Me.ReportViewer2)
         Me.Controls.Add(Me.panelImprimir)
         Me.Controls.Add(Me.ReportViewer1)
-        Me.Controls.Add(Me.TextBox2)
-        Me.Controls.Add(Me.TextBox1)
+        Me.Controls.Add(Me.txtRegistroDespachante)
+        Me.Controls.Add(Me.txtRegistroImportador)
         Me.Controls.Add(Me.txtNro)
         Me.Controls.Add(Me.txtFechaPresentacion)
         Me.Controls.Add(Me.txtFechaEntDeposito)
@@ -574,8 +574,8 @@ Partial Class frmDeclaracionIgnorarContenido
     Friend WithEvents txtFechaEntDeposito As System.Windows.Forms.TextBox
     Friend WithEvents txtFechaPresentacion As System.Windows.Forms.TextBox
     Friend WithEvents txtNro As System.Windows.Forms.TextBox
-    Friend WithEvents TextBox1 As System.Windows.Forms.TextBox
-    Friend WithEvents TextBox2 As System.Windows.Forms.TextBox
+    Friend WithEvents txtRegistroImportador As System.Windows.Forms.TextBox
+    Friend WithEvents txtRegistroDespachante As System.Windows.Forms.TextBox
     Friend WithEvents ReportViewer1 As Microsoft.Reporting.WinForms.ReportViewer
     Friend WithEvents panelVistaPrevia As System.Windows.Forms.Panel
     Friend WithEvents btnVistaPreviaDorso As System.Windows.Forms.Button
